@@ -28,6 +28,8 @@ Public Class NavTo
     Private Sub LoadFavorites()
         ' Get the favorites folder location
         Dim strFavdir As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Favorites)
+        ' Where the system names no Favorites folder (Mono on Linux), use the one in the user's profile.
+        If strFavdir = "" Then strFavdir = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Favorites")
 
         ' Add the favorites folder to the treeview
         TreeViewFavs.BeginUpdate()

@@ -27,12 +27,9 @@ Public Class SitesCollection
         ' once every selected site is gone.
         While ListBoxSites.SelectedItems.Count > 0
             Dim theclassothersite As ClassOtherSite = ListBoxSites.SelectedItems.Item(0)
-            Try
-                mtheusercontrol.OtherSitesCollection.Remove(theclassothersite.Order)
-            Catch ex As Exception
-                ' If removing by Order throws, the key one lower is tried instead.
-                mtheusercontrol.OtherSitesCollection.Remove(theclassothersite.Order - 1)
-            End Try
+            ' The list box holds the tile's sites in the tile's order, so a site's place in the list
+            ' is its place in the tile's 1-based collection.
+            mtheusercontrol.OtherSitesCollection.Remove(ListBoxSites.Items.IndexOf(theclassothersite) + 1)
             ListBoxSites.Items.Remove(theclassothersite)
         End While
 

@@ -283,7 +283,7 @@ Public Class UserControl1
 
     Sub ChangeCurrentSite(ByVal theSiteindex As Integer)
 
-        Dim mySite As ClassOtherSite = CType(OtherSitesCollection.Item(DisplaySiteIndex), ClassOtherSite)
+        Dim mySite As ClassOtherSite = CType(OtherSitesCollection.Item(theSiteindex), ClassOtherSite)
 
         Navigate(mySite.URL)
         DisplaySiteIndex = theSiteindex
@@ -382,13 +382,15 @@ Public Class UserControl1
 
     Private Sub EnabledToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnabledToolStripMenuItem.Click
 
-        ' DisplaySiteIndex must be between 1 and Count here. There is no handler around this
-        ' lookup.
-        Dim mySite As ClassOtherSite = CType(OtherSitesCollection.Item(DisplaySiteIndex), ClassOtherSite)
+        ' The site entry is looked up only when the tile has a current site (DisplaySiteIndex
+        ' between 1 and Count).
+        If DisplaySiteIndex > 0 Then
+            Dim mySite As ClassOtherSite = CType(OtherSitesCollection.Item(DisplaySiteIndex), ClassOtherSite)
 
-        ' The flag goes into both the site entry and the tile, so it survives cycling to another
-        ' site and back.
-        mySite.verticalscroll = True
+            ' The flag goes into both the site entry and the tile, so it survives cycling to another
+            ' site and back.
+            mySite.verticalscroll = True
+        End If
 
         mVerticalScroll = True
 
@@ -397,9 +399,11 @@ Public Class UserControl1
 
     Private Sub DisabledToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisabledToolStripMenuItem.Click
 
-        Dim mySite As ClassOtherSite = CType(OtherSitesCollection.Item(DisplaySiteIndex), ClassOtherSite)
+        If DisplaySiteIndex > 0 Then
+            Dim mySite As ClassOtherSite = CType(OtherSitesCollection.Item(DisplaySiteIndex), ClassOtherSite)
 
-        mySite.verticalscroll = False
+            mySite.verticalscroll = False
+        End If
 
         mVerticalScroll = False
 

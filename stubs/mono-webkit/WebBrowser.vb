@@ -71,7 +71,9 @@ Namespace Mono.WebKit
         End Sub
 
         Public Sub Go(ByVal url As String) Implements INavigation.Go
-            ' A browser loads after Navigate has returned, so the load is posted to the UI thread.
+            ' A browser loads after Navigate has returned, so the load is posted to the UI thread. A
+            ' reload from now on loads this url, even before it has loaded.
+            mUrl = url
             mUiThread.Post(AddressOf LoadPage, url)
         End Sub
 
@@ -103,7 +105,6 @@ Namespace Mono.WebKit
             Catch ex As System.Exception
                 ' A page that cannot be read still finishes loading, empty, like a browser's error page.
             End Try
-            mUrl = url
             mDocument = New Page(Me, url, html)
             RaiseEvent LoadCommited(Me, New LoadCommitedEventArgs(url))
             RaiseEvent LoadFinished(Me, New LoadFinishedEventArgs(url))
@@ -154,7 +155,7 @@ Namespace Mono.WebKit
         Public Sub New(ByVal browser As Engine, ByVal url As String, ByVal html As String)
             mBrowser = browser
             Me.Url = url
-            Dim found As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(html, "<title[^>]*>(.*?)</title>", Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline)
+            Dim found As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(html, "<title[^>]*>(.*?)</title\s*>", Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline)
             Title = System.Net.WebUtility.HtmlDecode(found.Groups(1).Value.Trim())
             Dim lines As String() = html.Split(ControlChars.Lf)
             Dim width As Integer = lines.Max(Function(line) line.Length) * CharWidth
