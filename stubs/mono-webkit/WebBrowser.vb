@@ -5,49 +5,54 @@
 ' times LineHeight high, its longest line times CharWidth wide, less the view's size.
 Namespace Mono.WebKit
 
+    ''' <summary>
+    ''' The class that Mono creates. Visual Basic cannot declare IWebBrowser.CreateNewWindow (its
+    ''' delegate returns a value), so creating it hands out a proxy instead: each IWebBrowser call goes
+    ''' to the Engine member of the same name and signature, if it has one.
+    ''' </summary>
     <EngineProxy()>
     Public Class WebBrowser
         Inherits ContextBoundObject
     End Class
 
     Public Class EngineProxyAttribute
-        Inherits System.Runtime.Remoting.Proxies.ProxyAttribute
+        Inherits ProxyAttribute
         Public Overrides Function CreateInstance(ByVal serverType As Type) As MarshalByRefObject
             Return New EngineProxy().GetTransparentProxy()
         End Function
     End Class
 
     Friend Class EngineProxy
-        Inherits System.Runtime.Remoting.Proxies.RealProxy
-        Implements System.Runtime.Remoting.IRemotingTypeInfo
+        Inherits RealProxy
+        Implements IRemotingTypeInfo
         Private mEngine As New Engine
 
         Public Sub New()
             MyBase.New(GetType(WebBrowser))
         End Sub
 
-        Public Overrides Function Invoke(ByVal msg As System.Runtime.Remoting.Messaging.IMessage) As System.Runtime.Remoting.Messaging.IMessage
-            If TypeOf msg Is System.Runtime.Remoting.Activation.IConstructionCallMessage Then
-                Return System.Runtime.Remoting.Services.EnterpriseServicesHelper.CreateConstructionReturnMessage(msg, GetTransparentProxy())
+        Public Overrides Function Invoke(ByVal msg As IMessage) As IMessage
+            If TypeOf msg Is IConstructionCallMessage Then
+                Return EnterpriseServicesHelper.CreateConstructionReturnMessage(msg, GetTransparentProxy())
             End If
-            Dim called As System.Runtime.Remoting.Messaging.IMethodCallMessage = msg
-            Dim method As System.Reflection.MethodInfo = GetType(Engine).GetMethod(called.MethodName, called.MethodSignature)
+            Dim called As IMethodCallMessage = msg
+            Dim method As Reflection.MethodInfo = GetType(Engine).GetMethod(called.MethodName, called.MethodSignature)
             Dim result As Object = Nothing
-            Dim returned As Type = DirectCast(called.MethodBase, System.Reflection.MethodInfo).ReturnType
+            Dim returned As Type = DirectCast(called.MethodBase, Reflection.MethodInfo).ReturnType
             If method IsNot Nothing Then
                 result = method.Invoke(mEngine, called.Args)
             ElseIf returned.IsValueType And returned IsNot GetType(Void) Then
                 ' A member that the engine leaves out returns its type's default.
                 result = Activator.CreateInstance(returned)
             End If
-            Return New System.Runtime.Remoting.Messaging.ReturnMessage(result, Nothing, 0, Nothing, called)
+            Return New ReturnMessage(result, Nothing, 0, Nothing, called)
         End Function
 
-        Public Function CanCastTo(ByVal fromType As Type, ByVal o As Object) As Boolean Implements System.Runtime.Remoting.IRemotingTypeInfo.CanCastTo
+        Public Function CanCastTo(ByVal fromType As Type, ByVal o As Object) As Boolean Implements IRemotingTypeInfo.CanCastTo
             Return fromType Is GetType(IWebBrowser)
         End Function
 
-        Public Property TypeName As String Implements System.Runtime.Remoting.IRemotingTypeInfo.TypeName
+        Public Property TypeName As String Implements IRemotingTypeInfo.TypeName
     End Class
 
     Public Class Engine
@@ -155,7 +160,7 @@ Namespace Mono.WebKit
         Public Sub New(ByVal browser As Engine, ByVal url As String, ByVal html As String)
             mBrowser = browser
             Me.Url = url
-            Dim found As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(html, "<title[^>]*>(.*?)</title\s*>", Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline)
+            Dim found As Match = Regex.Match(html, "<title[^>]*>(.*?)</title\s*>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Title = System.Net.WebUtility.HtmlDecode(found.Groups(1).Value.Trim())
             Dim lines As String() = html.Split(ControlChars.Lf)
             Dim width As Integer = lines.Max(Function(line) line.Length) * CharWidth
