@@ -152,7 +152,8 @@ Public Class NavTo
                 Catch ex As Exception
 
                 End Try
-                If tagvalue.Length > 0 Then
+                ' A folder's Tag is its disk path, which is no site.
+                If tagvalue.Length > 0 And Not System.IO.Directory.Exists(tagvalue) Then
                     ' New entries start scrolled to 0,0 with vertical scrolling off.
                     mWebBrowserControl.AddOtherSite(transYnode.Tag, transYnode.Text, 0, 0, False)
                 End If

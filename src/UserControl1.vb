@@ -129,7 +129,7 @@ Public Class UserControl1
         If ScrollPause = True Then ScrollPause = False
 
 
-        ' This shows the browser again after Navigate or Refresh hid it during loading.
+        ' This shows the browser again after Navigate hid it during loading.
         WebBrowser1.Show()
         WebBrowser1.Visible = True
         Application.DoEvents()
@@ -145,13 +145,13 @@ Public Class UserControl1
             WebBrowser1.Visible = False
             Application.DoEvents()
 
-            ' New Uri throws on a relative or malformed string. The exception is swallowed and
-            ' mURL keeps its old value.
+            ' New Uri throws on a relative or malformed string. The exception is swallowed, mURL
+            ' keeps its old value and the browser is shown again, as no NavComplete follows.
             WebBrowser1.Navigate(New Uri(URL))
             mURL = URL
 
         Catch ex As Exception
-
+            WebBrowser1.Visible = True
         End Try
     End Function
 
@@ -187,8 +187,8 @@ Public Class UserControl1
                         ScrollPause = True
 
 
-                        ' Wraps from the last entry back to 1.
-                        If DisplaySiteIndex = OtherSitesCollection.Count Then
+                        ' Wraps from the last entry, or from past it after a removal, back to 1.
+                        If DisplaySiteIndex >= OtherSitesCollection.Count Then
                             DisplaySiteIndex = 1
                         Else
                             DisplaySiteIndex = DisplaySiteIndex + 1
@@ -205,6 +205,8 @@ Public Class UserControl1
                         'navigate to self
                         WebBrowser1.Hide()
                         WebBrowser1.Refresh()
+                        ' A refresh need not raise DocumentCompleted, so NavComplete may not show it.
+                        WebBrowser1.Show()
 
                     End If
 
@@ -250,6 +252,8 @@ Public Class UserControl1
             If mVerticalScroll = False Then
                 WebBrowser1.Hide()
                 WebBrowser1.Refresh()
+                ' A refresh need not raise DocumentCompleted, so NavComplete may not show it.
+                WebBrowser1.Show()
             End If
         Catch ex As Exception
         End Try
@@ -335,14 +339,19 @@ Public Class UserControl1
 
 
     Private Sub UserControl1_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
-        Dim myflow As FlowLayoutPanel = Parent
-        Dim myindex As Integer = MyFlowPanelIndex()
-        ' The drag data is the source tile's index as text, set in Panel1_MouseClick.
-        Dim myasked As Integer = e.Data.GetData(DataFormats.Text).ToString
-        Dim myusercontrol As New UserControl1
-        myusercontrol = Parent.Controls(myasked)
-        ' Moving the dragged tile into this tile's index makes the flow panel reflow the others.
-        myflow.Controls.SetChildIndex(myusercontrol, myindex)
+        Try
+            Dim myflow As FlowLayoutPanel = Parent
+            Dim myindex As Integer = MyFlowPanelIndex()
+            ' The drag data is the source tile's index as text, set in Panel1_MouseClick. Other
+            ' text, dropped from another program, is no tile index and is ignored.
+            Dim myasked As Integer = e.Data.GetData(DataFormats.Text).ToString
+            Dim myusercontrol As New UserControl1
+            myusercontrol = Parent.Controls(myasked)
+            ' Moving the dragged tile into this tile's index makes the flow panel reflow the others.
+            myflow.Controls.SetChildIndex(myusercontrol, myindex)
+        Catch ex As Exception
+
+        End Try
     End Sub
 
     Private Sub UserControl1_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragEnter

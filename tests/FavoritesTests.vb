@@ -52,13 +52,14 @@ Public Class FavoritesTests
     End Sub
 
     <Fact>
-    Sub AddUrlAddsEveryTickedFavoriteEvenInAnUntickedFolder()
+    Sub AddUrlAddsEveryTickedFavoriteInAnyFolderButNoFolder()
         Dim tile As New UserControl1
         Using form As Form = Host.Show(tile)
             Host.Load(tile, Host.Page("Base"))
             Host.Answer(Sub() tile.AddURLToolStripMenuItem.PerformClick(),
                         Sub(dialog)
                             Ours(dialog).Nodes("Web One").Checked = True
+                            Ours(dialog).Nodes("Sub").Checked = True
                             Ours(dialog).Nodes("Sub").Nodes("Web Two").Checked = True
                             CType(dialog, NavTo).ButtonOk.PerformClick()
                         End Sub)

@@ -17,6 +17,7 @@ Public Class PageTests
             tile.Navigate("not a url")
             Assert.False(Host.WaitFor(Function() loaded() > 1, 0.5))
             Assert.Equal(url, tile.URL)
+            Assert.True(tile.WebBrowser1.Visible)
         End Using
     End Sub
 
@@ -35,8 +36,10 @@ Public Class PageTests
 
             ' At the page end the tile goes on through its list, and from the last back to the first.
             Dim loaded As Func(Of Integer) = Host.Loads(tile)
-            For Each expected As String In {"SiteA", "SiteB", "SiteA"}
+            ' After SiteB, the last site is removed (as Manage Sites does) while the tile shows it.
+            For Each expected As String In {"SiteA", "SiteB", "SiteA", "SiteB", "SiteA"}
                 Dim before As Integer = loaded()
+                If before = 4 Then tile.OtherSitesCollection.Remove(2)
                 Assert.True(ScrollUntil(tile, Function() loaded() > before), "no load after " & before)
                 Assert.Equal(expected, tile.LabelTitle.Text)
             Next
