@@ -109,7 +109,7 @@ Public Class NavTo
         Next
     End Sub
 
-    Private Sub frmAddFromFavorites_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub NavTo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The match is case-sensitive. Any other value keeps single selection.
         If mode = "add" Then
             TreeViewFavs.CheckBoxes = True
@@ -131,10 +131,10 @@ Public Class NavTo
                 MsgBox("Please select a favorite to browse to", MsgBoxStyle.Information)
             End If
         Else
-            Dim nodeTranverse As TreeNode
-            For Each nodeTranverse In TreeViewFavs.Nodes
+            Dim rootNode As TreeNode
+            For Each rootNode In TreeViewFavs.Nodes
                 'AddNodes the rootnode
-                AddNodes(nodeTranverse)
+                AddNodes(rootNode)
             Next
         End If
         ' The dialog closes in every case, even after the prompt.
@@ -142,25 +142,25 @@ Public Class NavTo
     End Sub
 
     Sub AddNodes(ByVal thenode As TreeNode)
-        Dim transYnode As TreeNode
+        Dim childNode As TreeNode
         ' Only children are checked, so the node passed in is never added itself.
-        For Each transYnode In thenode.Nodes
-            If transYnode.Checked = True Then
+        For Each childNode In thenode.Nodes
+            If childNode.Checked = True Then
                 Dim tagvalue As String = ""
                 Try
-                    tagvalue = transYnode.Tag
+                    tagvalue = childNode.Tag
                 Catch ex As Exception
 
                 End Try
                 ' A folder's Tag is its disk path, which is no site.
                 If tagvalue.Length > 0 And Not System.IO.Directory.Exists(tagvalue) Then
                     ' New entries start scrolled to 0,0 with vertical scrolling off.
-                    mWebBrowserControl.AddOtherSite(transYnode.Tag, transYnode.Text, 0, 0, False)
+                    mWebBrowserControl.AddOtherSite(childNode.Tag, childNode.Text, 0, 0, False)
                 End If
             End If
             ' Recurse into unchecked nodes too, so ticked items inside an unticked folder are
             ' still added.
-            AddNodes(transYnode)
+            AddNodes(childNode)
         Next
     End Sub
 End Class

@@ -94,23 +94,23 @@ Public Class UserControl1
     End Property
 
     Private Sub NavComplete(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
-        Dim reader As WebBrowser = DirectCast(sender, WebBrowser)
+        Dim browser As WebBrowser = DirectCast(sender, WebBrowser)
 
 
         Try
             ' The browser's own URL and title replace the stored ones, so any redirect shows up
             ' here.
-            mURL = reader.Url.ToString
+            mURL = browser.Url.ToString
 
-            LabelTitle.Text = reader.Document.Title
-            mTitle = reader.Document.Title
+            LabelTitle.Text = browser.Document.Title
+            mTitle = browser.Document.Title
 
             ' Both the HTML element and the body get the scroll values, because which of the two
             ' scrolls depends on the page's document mode.
-            reader.Document.GetElementsByTagName("HTML")(0).ScrollLeft = mscrollLeft
-            reader.Document.GetElementsByTagName("HTML")(0).ScrollTop = mscrollTop
-            reader.Document.Body.ScrollLeft = mscrollLeft
-            reader.Document.Body.ScrollTop = mscrollTop
+            browser.Document.GetElementsByTagName("HTML")(0).ScrollLeft = mscrollLeft
+            browser.Document.GetElementsByTagName("HTML")(0).ScrollTop = mscrollTop
+            browser.Document.Body.ScrollLeft = mscrollLeft
+            browser.Document.Body.ScrollTop = mscrollTop
 
 
 
