@@ -267,14 +267,12 @@ Public Class UserControl1
             ' does not overwrite a saved position.
             If mscrollLeft > 1 And DisplaySiteIndex > 0 Then
                 Dim mySite As ClassOtherSite = CType(OtherSitesCollection.Item(DisplaySiteIndex), ClassOtherSite)
-                mySite = CType(OtherSitesCollection.Item(DisplaySiteIndex), ClassOtherSite)
                 mySite.scrollLeft = mscrollLeft
             End If
 
             mscrollTop = WebBrowser1.Document.GetElementsByTagName("HTML")(0).ScrollTop
             If mscrollTop > 1 And DisplaySiteIndex > 0 Then
                 Dim mySite As ClassOtherSite = CType(OtherSitesCollection.Item(DisplaySiteIndex), ClassOtherSite)
-                mySite = CType(OtherSitesCollection.Item(DisplaySiteIndex), ClassOtherSite)
                 mySite.scrollTop = mscrollTop
             End If
 
@@ -345,8 +343,7 @@ Public Class UserControl1
             ' The drag data is the source tile's index as text, set in Panel1_MouseClick. Other
             ' text, dropped from another program, is no tile index and is ignored.
             Dim myasked As Integer = e.Data.GetData(DataFormats.Text).ToString
-            Dim myusercontrol As New UserControl1
-            myusercontrol = Parent.Controls(myasked)
+            Dim myusercontrol As UserControl1 = Parent.Controls(myasked)
             ' Moving the dragged tile into this tile's index makes the flow panel reflow the others.
             myflow.Controls.SetChildIndex(myusercontrol, myindex)
         Catch ex As Exception
